@@ -41,6 +41,9 @@ Public Class AboutTest
             Assert.Equal({"System Information Is Unavailable At This Time"}, SystemInfo(About, Started))
             WriteFile(Root, "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Shared Tools Location\MSINFO", Path.GetDirectoryName(Program))
             Assert.Equal({Program}, SystemInfo(About, Started))
+            ' A value longer than GetKeyValue's buffer can't be read, so the folder is used.
+            WriteFile(Root, "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Shared Tools\MSINFO\PATH", New String("x"c, 1024))
+            Assert.Equal({Program}, SystemInfo(About, Started))
             WriteFile(Root, "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Shared Tools\MSINFO\PATH", Other)
             Assert.Equal({Other}, SystemInfo(About, Started))
         End Using

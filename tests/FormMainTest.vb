@@ -153,4 +153,17 @@ Public Class FormMainTest
             Assert.Equal({3, True, False}, {Opt.AddPath, Opt.PrefixWithNumber, Opt.AskDelFile})
         End Using
     End Sub
+
+    <Fact>
+    Sub FirstStartHasNoTargetNoPlaylistAndAsksBeforeDeleting()
+        SaveSetting("M3USync", "Option", "Target", "/media/player")
+        DeleteSetting("M3USync")
+        Opt = New tOption
+        Using Main As New FormMain
+            Main.Show()
+            Assert.Equal("", Main.TextBoxTargetDir.Text)
+            Assert.Empty(Listed(Main))
+            Assert.True(Opt.AskDelFile)
+        End Using
+    End Sub
 End Class
