@@ -923,6 +923,8 @@ UserCancel:
             If Len(Dir(M3UPath, FileAttribute.Normal)) = 0 Then
                 MsgBox("The file " + M3UPath + " was not found and it will be removed from the list.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1)
                 ListBoxM3UFile.Items.Remove(M3UPath)
+                ' The next playlist has moved into this index, so it is read on the next pass.
+                ListInd = ListInd - 1
             Else
                 MyText = My.Computer.FileSystem.ReadAllText(M3UPath)
                 Do While MyText <> ""

@@ -8,7 +8,7 @@ Public Class FormMainTest
         Dim Gone = Path.Combine(Folder, "Gone.m3u")
 
         Using Answer As New DialogAnswer
-            Using Main = StartMain("/media/player", Playlist, Gone)
+            Using Main = StartMain("/media/player", Gone, Playlist)
                 Assert.Equal("/media/player", Main.TextBoxTargetDir.Text)
                 Assert.Equal({Playlist}, Main.ListBoxM3UFile.Items.Cast(Of String))
                 Assert.Equal("2", Main.LabelFile.Text)
