@@ -167,6 +167,11 @@ GetKeyError:      ' Cleanup After An Error Has Occured...
     End Function
 
     Private Sub LinkLabelCompanyHome_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelCompanyHome.LinkClicked
-        System.Diagnostics.Process.Start("http://bravotor.example")
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+            ' Mono can't open an address by itself, so xdg-open hands it to the browser.
+            System.Diagnostics.Process.Start("xdg-open", "http://bravotor.example")
+        Else
+            System.Diagnostics.Process.Start("http://bravotor.example")
+        End If
     End Sub
 End Class

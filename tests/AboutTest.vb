@@ -48,4 +48,23 @@ Public Class AboutTest
             Assert.Equal({Other}, SystemInfo(About, Started))
         End Using
     End Sub
+
+    <Fact>
+    Sub CompanyLinkOpensTheBrowserWithTheAddress()
+        Dim Root = NewFolder()
+        Dim Opened = Path.Combine(Root, "opened")
+        Dim Browser = WriteFile(Root, "browser", "#!/bin/sh" & vbLf & "echo $1 > " & Opened & vbLf)
+        Process.Start("chmod", "+x """ + Browser + """").WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", Browser)
+        Using Main = StartMain("", New String() {}), About = OpenAbout(Main)
+            Dim OnLinkClicked = GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            OnLinkClicked.Invoke(About.LinkLabelCompanyHome, {New LinkLabelLinkClickedEventArgs(About.LinkLabelCompanyHome.Links(0))})
+            Dim Wait = Stopwatch.StartNew()
+            Do While Not File.Exists(Opened) AndAlso Wait.ElapsedMilliseconds < 5000
+                Application.DoEvents()
+            Loop
+            Assert.Equal("http://bravotor.example", File.ReadAllText(Opened).Trim())
+            Assert.True(About.Visible)
+        End Using
+    End Sub
 End Class
