@@ -140,4 +140,27 @@ Public Class SyncTest
         End Using
         Assert.Empty(TargetFiles())
     End Sub
+
+    <Fact>
+    Sub SyncIsRefusedWhenTheDriveHasNotEnoughSpace()
+        Dim Drive = Path.Combine(Folder, "E:")
+        Dim Messages As List(Of String)
+        Directory.CreateDirectory(Drive)
+        Using Song As New FileStream(WriteFile(Folder, "Song.mp3", ""), FileMode.Open)
+            Song.SetLength(10L * 1024 * 1024 * 1024 * 1024)
+        End Using
+        Using Main = StartMain(Drive, WriteFile(Folder, "Mix.m3u", "Song.mp3"))
+            Opt.AddPath = 0
+            ' Without the check the copy would start and fill the disk: cancel it at once.
+            Using Guard As New Timer With {.Interval = 10}
+                AddHandler Guard.Tick, Sub() If Main.LabelStatus.Text.StartsWith("Adding: ") Then Main.ButtonCancel.PerformClick()
+                Guard.Start()
+                Messages = Sync(Main)
+            End Using
+            Assert.Single(Messages)
+            Assert.EndsWith("There is not enough space on the specified drive " + Drive, Messages(0))
+            Assert.True(Main.ButtonSync.Visible And Not Main.ButtonCancel.Visible)
+        End Using
+        Assert.Empty(Directory.GetFileSystemEntries(Drive))
+    End Sub
 End Class
