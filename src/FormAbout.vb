@@ -115,7 +115,7 @@ SysInfoErr:
         '------------------------------------------------------------
         ' Open RegKey Under KeyRoot {HKEY_LOCAL_MACHINE...}
         '------------------------------------------------------------
-        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, KEY_ALL_ACCESS, hKey) 'Open Registry Key
+        rc = RegOpenKeyEx(KeyRoot, KeyName, 0, KEY_QUERY_VALUE, hKey) 'Open Registry Key
 
         If (rc <> ERROR_SUCCESS) Then GoTo GetKeyError          ' Handle Error...
 

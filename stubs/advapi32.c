@@ -4,7 +4,10 @@
  * The registry is a plain folder tree below the folder that the REGISTRY_ROOT environment variable
  * names: a folder per hive (HKEY_LOCAL_MACHINE, ...), a key is a folder under it (its "\" parts
  * are sub-folders), and a value is a file in the key's folder whose text is its REG_SZ data.
- * The registry's own codes are returned: 0 success, 2 not found, 6 bad handle, 234 more data.
+ * As for a standard user, HKEY_LOCAL_MACHINE's keys open for reading only: asking for a write right
+ * (set value, create sub-key, create link) is refused.
+ * The registry's own codes are returned: 0 success, 2 not found, 5 access denied, 6 bad handle,
+ * 234 more data.
  */
 #include <stdio.h>
 #include <stdlib.h>
@@ -13,10 +16,13 @@
 
 #define ERROR_SUCCESS 0
 #define ERROR_FILE_NOT_FOUND 2
+#define ERROR_ACCESS_DENIED 5
 #define ERROR_INVALID_HANDLE 6
 #define ERROR_MORE_DATA 234
 #define REG_SZ 1
 #define MAX_KEYS 64
+#define LOCAL_MACHINE 2 /* HKEY_LOCAL_MACHINE's index in hives */
+#define KEY_WRITE_RIGHTS 0x26 /* KEY_SET_VALUE | KEY_CREATE_SUB_KEY | KEY_CREATE_LINK */
 
 static const char *hives[] = { "HKEY_CLASSES_ROOT", "HKEY_CURRENT_USER", "HKEY_LOCAL_MACHINE", "HKEY_USERS" };
 static char *keys[MAX_KEYS]; /* the folder of each open key; its handle is its index + 1 */
@@ -49,6 +55,10 @@ int RegOpenKeyExA(int hKey, const char *lpSubKey, int ulOptions, int samDesired,
     if (stat(folder, &st) != 0 || !S_ISDIR(st.st_mode)) {
         free(folder);
         return ERROR_FILE_NOT_FOUND;
+    }
+    if (hive == LOCAL_MACHINE && (samDesired & KEY_WRITE_RIGHTS)) {
+        free(folder);
+        return ERROR_ACCESS_DENIED;
     }
     for (handle = 0; handle < MAX_KEYS && keys[handle]; handle++)
         ;
