@@ -319,8 +319,8 @@ Public Class FormMain
                 ' *** Last line without line break ***
                 If MyPos = 0 Then MyPos = Len(MyText) + 1
 
-                ' *** Ignore comment line (line that starts with #) ***
-                If Microsoft.VisualBasic.Left(MyText, 1) <> "#" Then
+                ' *** Ignore comment line (line that starts with #) and empty line ***
+                If Microsoft.VisualBasic.Left(MyText, 1) <> "#" And MyPos > 1 Then
 
                     ' *** Get only the 1st line ***
                     MP3Dir = Microsoft.VisualBasic.Left(MyText, MyPos - 1)
@@ -934,8 +934,8 @@ UserCancel:
                     ' *** Last line without line break ***
                     If FilePos = 0 Then FilePos = Len(MyText) + 1
 
-                    ' *** Needed to ignore the comment #
-                    If Microsoft.VisualBasic.Left(MyText, 1) <> "#" Then
+                    ' *** Needed to ignore the comment # and the empty line
+                    If Microsoft.VisualBasic.Left(MyText, 1) <> "#" And FilePos > 1 Then
 
                         ' *** Get the file inside the m3u ***
                         MP3File = Microsoft.VisualBasic.Left(MyText, FilePos - 1)

@@ -4,7 +4,7 @@ Public Class FormMainTest
         Dim Folder = NewFolder()
         WriteFile(Folder, "Rock\01 One.mp3", "12345")
         Dim Rooted = WriteFile(Folder, "Rock\02 Two.mp3", "123").Replace("/", "\")
-        Dim Playlist = WriteFile(Folder, "Rock.m3u", "#EXTM3U" & vbCrLf & "Rock\01 One.mp3" & vbCrLf & Rooted & vbCrLf & "Rock\03 Gone.mp3" & vbCrLf)
+        Dim Playlist = WriteFile(Folder, "Rock.m3u", "#EXTM3U" & vbCrLf & "Rock\01 One.mp3" & vbCrLf & vbCrLf & Rooted & vbCrLf & "Rock\03 Gone.mp3" & vbCrLf)
         Dim Gone = Path.Combine(Folder, "Gone.m3u")
 
         Using Answer As New DialogAnswer

@@ -100,6 +100,8 @@ Public Class SyncTest
         WriteFile(Folder, "Song.mp3", "song")
         Using Main = StartMain(Target, WriteFile(Folder, "Mix.m3u", "Song.mp3" & vbLf & "Gone.mp3" & vbLf))
             Opt.AddPath = 0
+            ' The playlist gets an empty line while the window is open; Sync skips it.
+            WriteFile(Folder, "Mix.m3u", "Song.mp3" & vbLf & vbLf & "Gone.mp3" & vbLf)
             Sync(Main, Sub(Dialog)
                            Missing.AddRange(CType(Dialog, FormMissingFile).ListBoxMissingFile.Items.Cast(Of String))
                            CType(Dialog, FormMissingFile).ButtonOk.PerformClick()
