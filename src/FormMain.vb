@@ -668,8 +668,8 @@ Public Class FormMain
                         ProgressBarFile.Value = 0
                         ' CancelCopy is passed by reference; a Cancel click handled during the
                         ' progress callback's DoEvents sets it to -1, which makes CopyFileEx stop
-                        ' the copy under way.
-                        CopyFileEx(FileSrcName, DstDir + FileDstName, ProgressRoutine, 0, CancelCopy, 0)
+                        ' the copy under way. A copy that fails otherwise ends the sync with an error.
+                        If CopyFileEx(FileSrcName, DstDir + FileDstName, ProgressRoutine, 0, CancelCopy, 0) = 0 And CancelCopy = 0 Then Err.Raise(vbObjectError, , "The file " + FileSrcName + " could not be copied to " + DstDir + FileDstName + ".")
 
                     ElseIf SrcDirList(DirInd).FileName(FileInd).ReplaceFile = True Then
 
@@ -678,7 +678,7 @@ Public Class FormMain
                         ProgressBarFile.Visible = True
                         ProgressBarFile.Value = 0
                         Kill(DstDir + FileDstName)
-                        CopyFileEx(FileSrcName, DstDir + FileDstName, ProgressRoutine, 0, CancelCopy, 0)
+                        If CopyFileEx(FileSrcName, DstDir + FileDstName, ProgressRoutine, 0, CancelCopy, 0) = 0 And CancelCopy = 0 Then Err.Raise(vbObjectError, , "The file " + FileSrcName + " could not be copied to " + DstDir + FileDstName + ".")
 
                     End If
 

@@ -113,6 +113,18 @@ Public Class SyncTest
     End Sub
 
     <Fact>
+    Sub FailedCopyIsReportedAndNotCountedAsCopied()
+        WriteFile(Folder, "Song.mp3", "song")
+        Directory.CreateDirectory(Path.Combine(Target, "Song.mp3"))
+        Using Main = StartMain(Target, WriteFile(Folder, "Mix.m3u", "Song.mp3"))
+            Opt.AddPath = 0
+            Opt.PrefixWithNumber = False
+            Assert.Equal({"ButtonSync_Click() The file " + Folder + "\Song.mp3 could not be copied to " + Target + "\Song.mp3."}, Sync(Main))
+            Assert.DoesNotContain("completed", Main.LabelStatus.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Sub EmptyTargetIsRefused()
         Using Main = StartMain("", WriteFile(Folder, "Mix.m3u", "Song.mp3"))
             Assert.Equal({"You must provide a target directory."}, Sync(Main))
