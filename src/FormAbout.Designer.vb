@@ -162,7 +162,7 @@ Partial Class FormAbout
         '
         'SysInfoButton
         '
-        Me.SysInfoButton.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.SysInfoButton.DialogResult = System.Windows.Forms.DialogResult.None
         Me.SysInfoButton.Dock = System.Windows.Forms.DockStyle.Left
         Me.SysInfoButton.Location = New System.Drawing.Point(135, 229)
         Me.SysInfoButton.Name = "SysInfoButton"

@@ -783,8 +783,10 @@ UserCancel:
         FilePath = GetFilePath(MP3File)
         ' *** Remove drive in the path ***
         PathPos = InStr(FilePath, ":")
-        ' Skips both the colon and the backslash after it, so "D:\Music" becomes "Music".
+        ' Skips both the colon and the backslash after it, so "D:\Music" becomes "Music"; a path
+        ' rooted with "\" and no drive loses that "\", so "\Music" becomes "Music" too.
         If PathPos > 0 Then FilePath = Mid(FilePath, PathPos + 2)
+        If Mid(FilePath, 1, 1) = "\" Then FilePath = Mid(FilePath, 2)
 
         Select Case Opt.AddPath
 
@@ -976,7 +978,8 @@ RefreshFileStatERR:
     ''' CancelCopy instead.
     ''' </summary>
     Private Function CopyProgress(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
-        ProgressBarFile.Value = Int(totalBytesTransferred / totalFileSize * 100)
+        ' An empty file has nothing to show, and dividing by its zero size would fail.
+        If totalFileSize > 0 Then ProgressBarFile.Value = Int(totalBytesTransferred / totalFileSize * 100)
         LabelFileSize.Text = Format(totalBytesTransferred / (1024 * 1024), "###,###,##0.0") + "/" + Format(totalFileSize / (1024 * 1024), "###,###,##0.0") + " MB"
         ' This is what lets a Cancel click run while a file is copying.
         Application.DoEvents()
