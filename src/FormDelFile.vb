@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Public Class FormDelFile
-    Private Sub FormDefFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormDelFile_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim I As UInteger
         Dim strMsg As String
         CheckBoxAskDelFile.Checked = Opt.AskDelFile

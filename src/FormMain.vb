@@ -109,9 +109,8 @@ Public Class FormMain
     Private Sub ButtonAddM3UFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddM3UFile.Click
         Dim ListInd As Integer
         Dim FileInd As Short
-        Dim FileExist As Short
         Dim dlgOpen As New OpenFileDialog
-        Dim TempFileNane As String
+        Dim TempFileName As String
 
         On Error Resume Next
 
@@ -123,22 +122,21 @@ Public Class FormMain
 
         If dlgOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             For FileInd = 0 To UBound(dlgOpen.FileNames)
-                TempFileNane = dlgOpen.FileNames(FileInd)
+                TempFileName = dlgOpen.FileNames(FileInd)
                 ' Dir returns an empty string for a path that does not exist, so a zero length
                 ' skips the file.
-                FileExist = Len(Dir(TempFileNane))
-                If FileExist > 0 Then
+                If Len(Dir(TempFileName)) > 0 Then
                     For ListInd = 0 To ListBoxM3UFile.Items.Count - 1
-                        If TempFileNane = ListBoxM3UFile.Items.Item(ListInd) Then
+                        If TempFileName = ListBoxM3UFile.Items.Item(ListInd) Then
                             Exit For
                         End If
                     Next
                     ' ListInd reaches Items.Count only when the loop ran out without Exit For,
                     ' i.e. no exact, case-sensitive match was found.
                     If ListInd = ListBoxM3UFile.Items.Count Then
-                        ListBoxM3UFile.Items.Add(TempFileNane)
+                        ListBoxM3UFile.Items.Add(TempFileName)
                     Else
-                        MsgBox("The file " + TempFileNane + " was already in the list.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, "Error - " + Me.Text)
+                        MsgBox("The file " + TempFileName + " was already in the list.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1, "Error - " + Me.Text)
                     End If
                 End If
             Next
