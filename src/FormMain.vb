@@ -231,7 +231,7 @@ Public Class FormMain
         Dim DirInd As Integer
         Dim FileInd As Integer
         Dim FileStat As UInteger
-        Dim FileSuffix As Integer
+        Dim SrcDirInd As Integer
         Dim SrcFileInd As Integer
         Dim DstDir As String
         Dim DstDrive As String
@@ -240,11 +240,11 @@ Public Class FormMain
         Dim MyPos As Integer
         Dim ListInd As Integer
         Dim M3UFile As String
-        Dim MP3Dir As String
+        Dim MP3File As String
         Dim MP3DstDir As String
         Dim M3UDir As String
         Dim NbSrcFile As UInteger
-        Dim NbDirInDstDirList As Integer
+        Dim NbDirInSrcDirList As Integer
         Dim NbFileInDstDirList As UInteger
         Dim TotalFileToDelete As UInteger
         Dim TotalFileToCopy As UInteger
@@ -290,7 +290,7 @@ Public Class FormMain
         ' *** Count the total of source file(s) ***
         '    Set to 0 and will be fill by the loop below
         NbSrcFile = 0
-        NbDirInDstDirList = 0   ' *** number of different directory in the destination Dir List
+        NbDirInSrcDirList = 0   ' *** number of different destination directory in the source Dir List
 
         For ListInd = 0 To ListBoxM3UFile.Items.Count - 1
 
@@ -321,26 +321,26 @@ Public Class FormMain
                 If Microsoft.VisualBasic.Left(MyText, 1) <> "#" And MyPos > 1 Then
 
                     ' *** Get only the 1st line ***
-                    MP3Dir = Microsoft.VisualBasic.Left(MyText, MyPos - 1)
+                    MP3File = Microsoft.VisualBasic.Left(MyText, MyPos - 1)
 
                     ' *** Get the new target path for the MP3 file ***
-                    MP3DstDir = DstDir + GetAddedPath(MP3Dir, M3UFile)
+                    MP3DstDir = DstDir + GetAddedPath(MP3File, M3UFile)
 
                     ' *** Add M3U path if necessary ***
-                    If Mid(MP3Dir, 1, 1) <> "\" And Mid(MP3Dir, 2, 1) <> ":" Then
+                    If Mid(MP3File, 1, 1) <> "\" And Mid(MP3File, 2, 1) <> ":" Then
                         ' MP3DstDir was built above from the entry as written, so for a relative
                         ' entry only its own sub-folders feed GetAddedPath; the playlist folder is
                         ' prepended only to the source path. An entry counts as absolute when it
                         ' starts with "\" or has ":" as its second character.
-                        MP3Dir = M3UDir + MP3Dir
+                        MP3File = M3UDir + MP3File
                     End If
 
                     ' *** Is the target path is already in the list ***
-                    For DirInd = 0 To NbDirInDstDirList - 1
+                    For DirInd = 0 To NbDirInSrcDirList - 1
                         ' Entries sharing a destination folder are grouped under one SrcDirList
                         ' item; a match grows that item's FileName array by one slot for the new
                         ' entry. When the loop ends without a match, DirInd equals
-                        ' NbDirInDstDirList and a new item is appended below.
+                        ' NbDirInSrcDirList and a new item is appended below.
                         If SrcDirList(DirInd).DirName = MP3DstDir Then
                             ' *** Add a new entry in the list ***
                             ReDim Preserve SrcDirList(DirInd).FileName(SrcDirList(DirInd).NbFile)
@@ -349,18 +349,18 @@ Public Class FormMain
                     Next
 
                     ' *** Add a new target path if necessary ***
-                    If DirInd = NbDirInDstDirList Then
+                    If DirInd = NbDirInSrcDirList Then
                         ' *** Add a new entry in the list ***
-                        ReDim Preserve SrcDirList(NbDirInDstDirList)
+                        ReDim Preserve SrcDirList(NbDirInSrcDirList)
                         ' *** Initialize the fields ***
-                        SrcDirList(NbDirInDstDirList).DirName = MP3DstDir
-                        ReDim SrcDirList(NbDirInDstDirList).FileName(0)
-                        SrcDirList(NbDirInDstDirList).NbFile = 0
-                        NbDirInDstDirList = NbDirInDstDirList + 1
+                        SrcDirList(NbDirInSrcDirList).DirName = MP3DstDir
+                        ReDim SrcDirList(NbDirInSrcDirList).FileName(0)
+                        SrcDirList(NbDirInSrcDirList).NbFile = 0
+                        NbDirInSrcDirList = NbDirInSrcDirList + 1
                     End If
 
                     ' *** Add the source file path in the Source directory list
-                    SrcDirList(DirInd).FileName(SrcDirList(DirInd).NbFile).SrcName = MP3Dir
+                    SrcDirList(DirInd).FileName(SrcDirList(DirInd).NbFile).SrcName = MP3File
                     ' *** By default add all file ***
                     SrcDirList(DirInd).FileName(SrcDirList(DirInd).NbFile).CopyFile = True
                     SrcDirList(DirInd).FileName(SrcDirList(DirInd).NbFile).ReplaceFile = False
@@ -382,7 +382,7 @@ Public Class FormMain
         Next
 
         ' *** Calculate the new filename for the target directory ***
-        For DirInd = 0 To NbDirInDstDirList - 1
+        For DirInd = 0 To NbDirInSrcDirList - 1
             For FileInd = 0 To SrcDirList(DirInd).NbFile - 1
                 ' The number is the entry's 1-based position within its own destination folder,
                 ' while the padding width comes from NbSrcFile, the count over all playlists.
@@ -468,17 +468,17 @@ Public Class FormMain
             If DstDirList(DirInd).NbFile > 0 Then
 
                 ' *** Is the target directory is still in the destination list ***
-                For FileSuffix = 0 To UBound(SrcDirList)
+                For SrcDirInd = 0 To UBound(SrcDirList)
                     ' Folders are matched by full path text; both lists end each path with "\",
                     ' which lets the strings compare equal.
-                    If DstDirList(DirInd).DirName = SrcDirList(FileSuffix).DirName Then
+                    If DstDirList(DirInd).DirName = SrcDirList(SrcDirInd).DirName Then
                         Exit For
                     End If
                 Next
 
                 ' *** yes, the directory is not in the destination list
                 '     All the file must be deleted
-                If FileSuffix = UBound(SrcDirList) + 1 Then
+                If SrcDirInd = UBound(SrcDirList) + 1 Then
                     ' *** Add the file in the list ***
                     For MyPos = 0 To DstDirList(DirInd).NbFile - 1
                         ' A target folder that no source entry maps to has every one of its files
@@ -492,20 +492,20 @@ Public Class FormMain
                     '     Don't copy if it does not needed (same file name in target dir must for the src dir)
                     For MyPos = 0 To DstDirList(DirInd).NbFile - 1
                         FileDstName = DstDirList(DirInd).FileName(MyPos)
-                        For SrcFileInd = 0 To SrcDirList(FileSuffix).NbFile - 1
+                        For SrcFileInd = 0 To SrcDirList(SrcDirInd).NbFile - 1
                             ' A target file is kept only when its name equals a computed DstName
                             ' in the matching folder, compared as exact, case-sensitive strings;
                             ' that match also marks the source as already present. With numbering
                             ' on, reordering a playlist changes the names, so the old files are
                             ' deleted and the songs copied again.
-                            If FileDstName = SrcDirList(FileSuffix).FileName(SrcFileInd).DstName Then
-                                SrcDirList(FileSuffix).FileName(SrcFileInd).CopyFile = False
+                            If FileDstName = SrcDirList(SrcDirInd).FileName(SrcFileInd).DstName Then
+                                SrcDirList(SrcDirInd).FileName(SrcFileInd).CopyFile = False
                                 Exit For
                             End If
                         Next
 
                         ' *** Check is the file was not found in the target dir ***
-                        If SrcFileInd = SrcDirList(FileSuffix).NbFile Then
+                        If SrcFileInd = SrcDirList(SrcDirInd).NbFile Then
                             ReDim Preserve FileToDeleteList(FileToDelete)
                             FileToDeleteList(FileToDelete) = DstDirList(DirInd).DirName + DstDirList(DirInd).FileName(MyPos)
                             FileToDelete = FileToDelete + 1
@@ -905,8 +905,8 @@ UserCancel:
         Dim ListInd As Integer
         Dim FileStat As UInteger
         Dim MP3File As String
-        Dim MP3Path As String
-        Dim M3UPath As String
+        Dim M3UDir As String
+        Dim M3UFile As String
 
         On Error GoTo RefreshFileStatERR
 
@@ -917,16 +917,16 @@ UserCancel:
             ' Items.Remove below shortens the list while the For bound stays fixed; this guard
             ' stops the index from running past the end.
             If ListInd >= ListBoxM3UFile.Items.Count Then Exit For
-            M3UPath = ListBoxM3UFile.Items.Item(ListInd)
-            MP3Path = GetFilePath(M3UPath) + "\"
+            M3UFile = ListBoxM3UFile.Items.Item(ListInd)
+            M3UDir = GetFilePath(M3UFile) + "\"
 
-            If Len(Dir(M3UPath, FileAttribute.Normal)) = 0 Then
-                MsgBox("The file " + M3UPath + " was not found and it will be removed from the list.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1)
-                ListBoxM3UFile.Items.Remove(M3UPath)
+            If Len(Dir(M3UFile, FileAttribute.Normal)) = 0 Then
+                MsgBox("The file " + M3UFile + " was not found and it will be removed from the list.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly + MsgBoxStyle.DefaultButton1)
+                ListBoxM3UFile.Items.Remove(M3UFile)
                 ' The next playlist has moved into this index, so it is read on the next pass.
                 ListInd = ListInd - 1
             Else
-                MyText = My.Computer.FileSystem.ReadAllText(M3UPath)
+                MyText = My.Computer.FileSystem.ReadAllText(M3UFile)
                 Do While MyText <> ""
                     ' *** Search for a \r or a \n ***
                     FilePos = InStr(MyText, vbCr)
@@ -940,7 +940,7 @@ UserCancel:
                         ' *** Get the file inside the m3u ***
                         MP3File = Microsoft.VisualBasic.Left(MyText, FilePos - 1)
                         ' *** Add the m3u path if only the file name without path in the m3u ***
-                        If Mid(MP3File, 1, 1) <> "\" And Mid(MP3File, 2, 1) <> ":" Then MP3File = MP3Path + MP3File
+                        If Mid(MP3File, 1, 1) <> "\" And Mid(MP3File, 2, 1) <> ":" Then MP3File = M3UDir + MP3File
 
                         ' *** Check if the file is present on the HD ***
                         If Len(Dir(MP3File, FileAttribute.Normal)) > 0 Then
