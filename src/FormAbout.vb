@@ -121,7 +121,7 @@ SysInfoErr:
 
         ' Buffer of 1024 characters. A value longer than this makes the query fail, so the
         ' function returns False.
-        tmpVal = New String(Chr(0), 1024)                     ' Allocate Variable Space
+        tmpVal = New String(vbNullChar, 1024)                 ' Allocate Variable Space
         KeyValSize = 1024                                       ' Mark Variable Size
 
         '------------------------------------------------------------

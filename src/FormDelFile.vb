@@ -10,7 +10,6 @@ Public Class FormDelFile
         For I = 0 To UBound(FileToDeleteList)
             ListBoxDelFile.Items.Add(FileToDeleteList(I))
         Next I
-        strMsg = ""
         If I > 1 Then
             strMsg = "The following " & I & " files are not in the specified playlist." & vbCrLf
         Else

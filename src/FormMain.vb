@@ -313,7 +313,7 @@ Public Class FormMain
                 MyPos = InStr(MyText, vbCr)
                 ' For CRLF lines the line ends at the CR, and the LF after it is skipped by the
                 ' jump at the end of the loop; a lone LF is used when there is no CR.
-                If MyPos = 0 Then MyPos = InStr(MyText, Chr(10))
+                If MyPos = 0 Then MyPos = InStr(MyText, vbLf)
                 ' *** Last line without line break ***
                 If MyPos = 0 Then MyPos = Len(MyText) + 1
 
@@ -372,7 +372,7 @@ Public Class FormMain
                 End If
 
                 ' *** Jump to the next line ***
-                MyPos = InStr(MyText, Chr(10))
+                MyPos = InStr(MyText, vbLf)
                 If MyPos > 0 Then
                     MyText = Mid(MyText, MyPos + 1)
                 Else
@@ -386,8 +386,7 @@ Public Class FormMain
             For FileInd = 0 To SrcDirList(DirInd).NbFile - 1
                 ' The number is the entry's 1-based position within its own destination folder,
                 ' while the padding width comes from NbSrcFile, the count over all playlists.
-                FileDstName = GetDstFile(SrcDirList(DirInd).FileName(FileInd).SrcName, FileInd + 1, NbSrcFile)
-                SrcDirList(DirInd).FileName(FileInd).DstName = FileDstName
+                SrcDirList(DirInd).FileName(FileInd).DstName = GetDstFile(SrcDirList(DirInd).FileName(FileInd).SrcName, FileInd + 1, NbSrcFile)
             Next
         Next
 
@@ -930,7 +929,7 @@ UserCancel:
                 Do While MyText <> ""
                     ' *** Search for a \r or a \n ***
                     FilePos = InStr(MyText, vbCr)
-                    If FilePos = 0 Then FilePos = InStr(MyText, Chr(10))
+                    If FilePos = 0 Then FilePos = InStr(MyText, vbLf)
                     ' *** Last line without line break ***
                     If FilePos = 0 Then FilePos = Len(MyText) + 1
 
@@ -952,7 +951,7 @@ UserCancel:
                         End If
                     End If
                     ' *** Jump to the next line ***
-                    FilePos = InStr(MyText, Chr(10))
+                    FilePos = InStr(MyText, vbLf)
                     If FilePos > 0 Then
                         MyText = Mid(MyText, FilePos + 1)
                     Else
