@@ -53,11 +53,11 @@ Class DialogAnswer
     End Sub
 
     Private Sub TimerAnswer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerAnswer.Tick
-        Dim MessageText = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim PrivateInstance = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Dialog.Modal AndAlso Dialog.Visible Then
                 TimerAnswer.Stop()
-                Dim Field = Dialog.GetType().GetField("msgbox_text", MessageText)
+                Dim Field = Dialog.GetType().GetField("msgbox_text", PrivateInstance)
                 If Field IsNot Nothing Then
                     Messages.Add(Field.GetValue(Dialog))
                     Dialog.Close()
